@@ -11,8 +11,8 @@ Public Class FormConfig
         '画像設定
         PictureBox1.Image = CType(gImageResourceTbl.Item(gImageFileNames(0).ToString), Bitmap)
         '初期表示値
-        txtInstallDir.Text = "C:\Program Files (x86)\GalvoTix MetaTrader4"
-        txtProgramGroup.Text = "GalvoTix MetaTrader4"
+        txtInstallDir.Text = DEFAULT_INSTALL_FOLDER
+        txtProgramGroup.Text = DEFAULT_PROGRAM_GROUP
 
         ''言語リソースより文字をセットする
         btnPrev.Text = gTextResourceTbl.Item(Common.TextColumnNames.prev1.ToString)

@@ -1,3 +1,5 @@
+[assembly: System.Reflection.AssemblyVersion(GalvoTix.ProjectCommon.ProductVersion)]
+
 namespace GalvoTix
 {
     /// <summary>
