@@ -37,7 +37,7 @@ namespace booster
             }
             // The mutex name is a fixed GUID plus a hash of the install path. A zero wait makes a
             // second copy from the same folder quit at once.
-            if (!CheckMutex.WaitOne(TimeSpan.Zero, false))
+            if (CheckMutex != null && !CheckMutex.WaitOne(TimeSpan.Zero, false))
             {
                 // 多重起動時
                 CheckMutex.Close();     // ハンドルを閉じる

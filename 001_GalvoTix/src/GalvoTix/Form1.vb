@@ -17,6 +17,7 @@ Public Class Form1
         If cmn.SetupResource = False Then
             MessageBox.Show(gTextResourceTbl(Common.TextColumnNames.err.ToString()), "error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Close()
+            Return
         End If
         '最大化ボタンを無効にする
         Me.MaximizeBox = Not Me.MaximizeBox

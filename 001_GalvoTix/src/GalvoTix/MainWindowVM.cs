@@ -288,7 +288,8 @@ namespace GalvoTix
                 catch (Exception ex)
                 {
                     MessageBox.Show(ex.Message, "error", MessageBoxButton.OK, MessageBoxImage.Hand);
-                    Directory.Delete(tempDirName, true);
+                    // The temp folder may not exist, so a failed cleanup must not skip the exit.
+                    try { Directory.Delete(tempDirName, true); } catch (Exception) { }
                     Environment.Exit(-1);
                     break;
                 }
