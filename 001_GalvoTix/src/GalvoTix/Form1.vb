@@ -24,9 +24,8 @@ Public Class Form1
         '最小化ボタンを無効にする
         Me.MinimizeBox = Not Me.MinimizeBox
 
-        ' The logo is the image stored under the first name in gImageFileNames, and it must be a
-        ' Bitmap for this cast.
-        PictureBox1.Image = CType(gImageResourceTbl(gImageFileNames(0).ToString), Bitmap)
+        ' The logo is the image stored under the first name in gImageFileNames.
+        PictureBox1.Image = gImageResourceTbl(gImageFileNames(0))
         ' The lookup keys are the member names of Common.TextColumnNames, so renaming an enum
         ' member changes the key looked up.
         txtLicense.Text = gTextResourceTbl(Common.TextColumnNames.License.ToString)

@@ -9,7 +9,7 @@ Public Class FormConfig
         Me.MinimizeBox = Not Me.MinimizeBox
 
         '画像設定
-        PictureBox1.Image = CType(gImageResourceTbl.Item(gImageFileNames(0).ToString), Bitmap)
+        PictureBox1.Image = gImageResourceTbl.Item(gImageFileNames(0))
         '初期表示値
         txtInstallDir.Text = DEFAULT_INSTALL_FOLDER
         txtProgramGroup.Text = DEFAULT_PROGRAM_GROUP
@@ -39,7 +39,7 @@ Public Class FormConfig
 
         ' Only OK replaces the path. Cancelling keeps what the user typed.
         If FolderBrowserDialog1.ShowDialog(Me) = DialogResult.OK Then
-            txtInstallDir.Text = FolderBrowserDialog1.SelectedPath.ToString
+            txtInstallDir.Text = FolderBrowserDialog1.SelectedPath
         End If
 
     End Sub

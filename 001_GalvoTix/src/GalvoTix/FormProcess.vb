@@ -12,7 +12,7 @@ Public Class FormProcess
 
     Private Sub FormProcess_Load(sender As Object, e As EventArgs) Handles Me.Load
         '画像設定
-        PictureBox1.Image = CType(gImageResourceTbl(gImageFileNames(0).ToString), Bitmap)
+        PictureBox1.Image = gImageResourceTbl(gImageFileNames(0))
         ''言語リソースより文字をセットする
         lblMessage.Text = gTextResourceTbl(Common.TextColumnNames.messageProcess.ToString)
         btnFinish.Text = gTextResourceTbl(Common.TextColumnNames.finish1.ToString)
