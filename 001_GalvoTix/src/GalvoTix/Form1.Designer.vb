@@ -26,7 +26,7 @@ Partial Class Form1
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form1))
         Me.btnCancel = New System.Windows.Forms.Button()
         Me.btnConfig = New System.Windows.Forms.Button()
-        Me.Label2 = New System.Windows.Forms.Label()
+        Me.lblCompany = New System.Windows.Forms.Label()
         Me.lblMessage1 = New System.Windows.Forms.Label()
         Me.txtLicense = New System.Windows.Forms.TextBox()
         Me.Panel1 = New System.Windows.Forms.Panel()
@@ -57,16 +57,16 @@ Partial Class Form1
         Me.btnConfig.Text = "設定"
         Me.btnConfig.UseVisualStyleBackColor = True
         '
-        'Label2
+        'lblCompany
         '
-        Me.Label2.AutoSize = True
-        Me.Label2.Font = New System.Drawing.Font("MS UI Gothic", 8.307693!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.Label2.Location = New System.Drawing.Point(6, 341)
-        Me.Label2.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
-        Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(214, 12)
-        Me.Label2.TabIndex = 14
-        Me.Label2.Text = "       Sample Brokerage Ltd."
+        Me.lblCompany.AutoSize = True
+        Me.lblCompany.Font = New System.Drawing.Font("MS UI Gothic", 8.307693!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblCompany.Location = New System.Drawing.Point(6, 341)
+        Me.lblCompany.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
+        Me.lblCompany.Name = "lblCompany"
+        Me.lblCompany.Size = New System.Drawing.Size(214, 12)
+        Me.lblCompany.TabIndex = 14
+        Me.lblCompany.Text = "       Sample Brokerage Ltd."
         '
         'lblMessage1
         '
@@ -139,7 +139,7 @@ Partial Class Form1
         Me.Controls.Add(Me.LinkLabel1)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnConfig)
-        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.lblCompany)
         Me.Controls.Add(Me.lblMessage1)
         Me.Controls.Add(Me.txtLicense)
         Me.Controls.Add(Me.Panel1)
@@ -158,7 +158,7 @@ Partial Class Form1
 
     Friend WithEvents btnCancel As Button
     Friend WithEvents btnConfig As Button
-    Friend WithEvents Label2 As Label
+    Friend WithEvents lblCompany As Label
     Friend WithEvents lblMessage1 As Label
     Friend WithEvents txtLicense As TextBox
     Friend WithEvents Panel1 As Panel

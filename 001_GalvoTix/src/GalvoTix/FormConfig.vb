@@ -61,9 +61,9 @@ Public Class FormConfig
         Form1.installDir = txtInstallDir.Text.Trim
         Form1.programGroup = txtProgramGroup.Text.Trim
 
-        Dim obj = New FormProcess
-        obj.Show()
-        obj.SetBounds(Me.Left, Me.Top, Me.Width, Me.Height)
+        Dim FormProcess = New FormProcess
+        FormProcess.Show()
+        FormProcess.SetBounds(Me.Left, Me.Top, Me.Width, Me.Height)
         Me.Close()
     End Sub
 
