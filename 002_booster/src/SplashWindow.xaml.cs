@@ -98,7 +98,7 @@ namespace booster
                     {
                         // On a load failure isLoaded stays false, so the image is downloaded again
                         // below.
-                        imageName.Source = (new BitmapImage(new System.Uri(filePath)));
+                        splashImage.Source = new BitmapImage(new System.Uri(filePath));
                         LinkUrl = link;
                         isLoaded = true;
                         Logger.Log.Info("image is loaded.");
@@ -129,7 +129,7 @@ namespace booster
                 // terminal. LinkUrl stays empty, so clicks do nothing.
                 try
                 {
-                    imageName.Source = (new BitmapImage(new System.Uri(filePath)));
+                    splashImage.Source = new BitmapImage(new System.Uri(filePath));
                     LinkUrl = link;
                     Logger.Log.Info("image is loaded.");
                 }

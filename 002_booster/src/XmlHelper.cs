@@ -61,7 +61,6 @@ namespace booster
                 catch (Exception e)
                 {
                     if (message != null) { message(e.Message); }
-                    e = null;
                     return default(T);
                 }
             }
