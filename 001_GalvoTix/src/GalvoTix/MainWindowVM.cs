@@ -115,7 +115,7 @@ namespace GalvoTix
                     {
                         // Blank entries fall back to the defaults before any path is built from
                         // them.
-                        InstallFolder = Path.Combine(GlobalParams.DEFAULT_INSTALL_FOLDER);
+                        InstallFolder = GlobalParams.DEFAULT_INSTALL_FOLDER;
                     }
                     if (string.IsNullOrWhiteSpace(ProgramGroup))
                     {
@@ -159,18 +159,18 @@ namespace GalvoTix
                     }));
                     Thread.Sleep(1000);
                     // create ProgramGroup directory in Start Menu
-                    string discDir = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonPrograms), ProgramGroup);
+                    string groupDir = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonPrograms), ProgramGroup);
                     try
                     {
-                        if (!Directory.Exists(discDir))
+                        if (!Directory.Exists(groupDir))
                         {
-                            Directory.CreateDirectory(discDir);
+                            Directory.CreateDirectory(groupDir);
                         }
                     }
                     catch (Exception ex) { }
                     try
                     {
-                        string[] dirs = { discDir, Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)) };
+                        string[] dirs = { groupDir, Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) };
                         foreach (var dir in dirs)
                         {
                             // Created late-bound through dynamic. The object must offer
